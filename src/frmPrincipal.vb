@@ -67,6 +67,27 @@ Partial Public Class frmPrincipal
     Private Shared c4c920c32a0a4236fcca610ec869a74c3 As frmPrincipal
 #End Region
 
+    Private Sub lanzarPrincipal()
+        InitializeComponent()
+        color_padre = cd2965f9587991264464a2c52eaa7cb7d.ObtenercolorPadre
+        color_hijo = cd2965f9587991264464a2c52eaa7cb7d.ObtenercolorHijo
+        color_linea = cd2965f9587991264464a2c52eaa7cb7d.ObtenercolorLinea
+    End Sub
+
+    ' Reports read the same database as the form.
+    Private Sub AbroConexionInformes()
+        c8c325b12392febcfa2a4701dd2b933cf = New UtilidadesNet.ConexionNet(c16ddb025bab8dd7bed06e7bc6ff5b905)
+    End Sub
+
+    Private Function obtenerNombreBD() As String
+        Return System.IO.Path.GetFileNameWithoutExtension(Environment.GetEnvironmentVariable("LISTAPRECIOS_BD"))
+    End Function
+
+    Private Sub ObtenerDisco_Procesador(ByRef disco As String, ByRef proc As String)
+        disco = System.IO.Path.GetPathRoot(Application.StartupPath)
+        proc = Environment.GetEnvironmentVariable("PROCESSOR_IDENTIFIER")
+    End Sub
+
 #Region " Pantalla Inical Lista de Precios "
     Private Sub frmPrincipal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Rebuilds the wrapper around the same OleDbConnection the constructor stored.
@@ -209,7 +230,7 @@ Partial Public Class frmPrincipal
 
     End Sub
 
-    Private Sub boton_salir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub boton_salir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_salir.Click
         ' Clears the shared reference so it no longer points at a closed form.
         c4c920c32a0a4236fcca610ec869a74c3 = Nothing
         Me.Close()
@@ -219,7 +240,7 @@ Partial Public Class frmPrincipal
 
 #Region " Eventos Y Funciones de Lista de Precios "
 
-    Private Sub grid_lista_precios_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub grid_lista_precios_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_lista_precios.CellContentClick
         ' A RowIndex of -1 is a click on the header row, which must not select a list.
         If e.RowIndex > -1 Then
             'Guardamos en una variable global cual es la fila selecionada en el grid
@@ -323,7 +344,7 @@ Partial Public Class frmPrincipal
 
 #Region "Botones De Volver Y Cancelar"
 
-    Private Sub bt_volverlista_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub bt_volverlista_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_volverlista.Click
         Panel_lista.Visible = False
         panel_listaprecios.Visible = True
         bt_volverlista.Visible = False
@@ -370,7 +391,7 @@ Partial Public Class frmPrincipal
     ''' The button is hidden after the first click, so the product list is loaded once per visit to
     ''' the panel.
     ''' </summary>
-    Private Sub bt_anadirproductos_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub bt_anadirproductos_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_anadirproductos.Click
         'Hacemos visible el panel de añadir productos
         Panel_lista_producto.Visible = True
 
