@@ -216,7 +216,7 @@ Partial Public Class frmPrincipal
             Divisa = _Dtlista("Divisa")
             m_n = grid_lista_precios.RowCount
             Dim _fila As Integer = grid_lista_precios.Rows.Add()
-            grid_lista_precios.Rows(m_n).Cells(0).Value = Activa
+            grid_lista_precios.Rows(m_n).Cells(0).Value = _Dtlista("Id_Lista")
             grid_lista_precios.Rows(m_n).Cells(1).Value = nombre_lista
             grid_lista_precios.Rows(m_n).Cells(2).Value = IIf(IsDBNull(_Dtlista("Cond_geografica")), "", _Dtlista("Cond_geografica"))
             ' In a custom format string "/" is the current culture's date separator, so the text
@@ -338,6 +338,30 @@ Partial Public Class frmPrincipal
 
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Loads the list whose id is in cdf0824… into the detail panel, with its fields disabled.
+    ''' </summary>
+    Sub cargardatoslista()
+        Dim _dtrLista As DataTableReader = c8c325b12392febcfa2a4701dd2b933cf.ConsultaBD_DataTableReader("select * from listas where Id_Lista=?", cdf0824a2e7fade8f27a63a803e3eac03)
+        If _dtrLista.Read Then
+            Txt_nombrelista.Text = _dtrLista("Nombre")
+            DateTimePicker_desde.Value = _dtrLista("fechadesde")
+            DateTimePicker_hasta.Value = _dtrLista("fechahasta")
+            DateTimePicker_horadesde.Text = DateTimePicker_desde.Value.ToString("HH:mm")
+            DateTimePicker_horahasta.Text = DateTimePicker_hasta.Value.ToString("HH:mm")
+        End If
+        grid_productosincluidos.Columns(2).DefaultCellStyle.Format = "F" & c87ceb3679e67061e311a3bb6cb718bc5
+        Dim _dtrProductos As DataTableReader = c8c325b12392febcfa2a4701dd2b933cf.ConsultaBD_DataTableReader("select lista_tarifa.Id_articulo, articulos.Nombre, lista_tarifa.Precio from lista_tarifa inner join articulos on articulos.Id_articulo = lista_tarifa.Id_articulo where lista_tarifa.Id_Lista=? order by articulos.Nombre", cdf0824a2e7fade8f27a63a803e3eac03)
+        While _dtrProductos.Read
+            grid_productosincluidos.Rows.Add(_dtrProductos("Id_articulo"), _dtrProductos("Nombre"), _dtrProductos("Precio"))
+        End While
+        Txt_nombrelista.Enabled = False
+        DateTimePicker_desde.Enabled = False
+        DateTimePicker_hasta.Enabled = False
+        DateTimePicker_horadesde.Enabled = False
+        DateTimePicker_horahasta.Enabled = False
     End Sub
 
 #End Region

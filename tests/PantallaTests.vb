@@ -9,7 +9,7 @@ insert into listas (Nombre, Activo, Cond_geografica, fechadesde, fechahasta, Fec
  ('Mayoristas', true, null, '2026-03-01 00:00:00', '2026-06-30 00:00:00', '2026-07-31 00:00:00', 'Web', 'USD');
 insert into articulos (Id_articulo, Nombre, Referencia, Codigo_Barras, Activo) values
  (1, 'Café', 'C01', '84001', true), (2, 'Té', 'T01', '84002', true), (3, 'Agua', 'A01', '84003', true), (4, 'Zumo', 'Z01', '84004', false);
-insert into lista_tarifa values (1, 1, 1.5);"
+insert into lista_tarifa values (1, 1, 1.5), (2, 2, 3.25);"
 
     Public Shared Function Abrir(formulario As frmPrincipal) As frmPrincipal
         formulario.Show()
