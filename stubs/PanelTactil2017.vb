@@ -26,8 +26,11 @@ Namespace PanelTactil2017
         Public Event ClickBoton(sender As Object, e As ObjetoPanel)
 
         Public Property Valor As Object
+        ' This button draws no label or picture of its own: their settings are only kept.
         Public Property VisibleLabel As Boolean
         Public Property ModoTamañoImagenPictureBox As PictureBoxSizeMode
+        Public Property ColorLetraLabel As Color
+        Public Property AlineacionTextoLabel As ContentAlignment
 
         Public Property ColorBoton As Color
             Get
@@ -35,24 +38,6 @@ Namespace PanelTactil2017
             End Get
             Set(value As Color)
                 BackColor = value
-            End Set
-        End Property
-
-        Public Property ColorLetraLabel As Color
-            Get
-                Return ForeColor
-            End Get
-            Set(value As Color)
-                ForeColor = value
-            End Set
-        End Property
-
-        Public Property AlineacionTextoLabel As ContentAlignment
-            Get
-                Return TextAlign
-            End Get
-            Set(value As ContentAlignment)
-                TextAlign = value
             End Set
         End Property
 

@@ -1,4 +1,3 @@
-Imports Lista_Precios
 Imports Lista_Precios.Tests.PantallaTests
 
 ''' <summary>View a price list, go back and delete one.</summary>

@@ -1,5 +1,3 @@
-Imports Lista_Precios
-
 ''' <summary>The price-list screen as the program opens it: lists, terminals, exit.</summary>
 Public Class PantallaTests
     Public Const Filas As String = "
