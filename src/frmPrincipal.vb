@@ -383,6 +383,75 @@ Partial Public Class frmPrincipal
 
 #End Region
 
+#Region "Aceptar, Cancelar y Nuevo"
+
+    ''' <summary>
+    ''' Moves the clicked product into the list, at a price of 0 until the user types it.
+    ''' </summary>
+    Private Sub grid_productos_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_productos.CellClick
+        If e.RowIndex > -1 Then
+            Dim _producto As DataRowView = grid_productos.Rows(e.RowIndex).DataBoundItem
+            grid_productosincluidos.Rows.Add(_producto("Id_articulo"), _producto("Nombre"), 0D)
+            _producto.Delete()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Saves the open list, or inserts the new one, then leaves the mode as Cancelar does.
+    ''' </summary>
+    Private Sub bt_aceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_aceptar.Click
+        grid_productosincluidos.EndEdit()
+        Dim desde As Date = DateTimePicker_desde.Value.Date + CDate(DateTimePicker_horadesde.Text).TimeOfDay
+        Dim hasta As Date = DateTimePicker_hasta.Value.Date + CDate(DateTimePicker_horahasta.Text).TimeOfDay
+        If c2fb861216e08fe9986c83d142411d2ca = "AnadirProductos" Then
+            c8c325b12392febcfa2a4701dd2b933cf.EjecutarBD("update listas set Nombre=?, fechadesde=?, fechahasta=? where Id_Lista=?", Txt_nombrelista.Text, desde, hasta, cdf0824a2e7fade8f27a63a803e3eac03)
+            c8c325b12392febcfa2a4701dd2b933cf.EjecutarBD("delete from lista_tarifa where Id_Lista=?", cdf0824a2e7fade8f27a63a803e3eac03)
+            For Each _fila As DataGridViewRow In grid_productosincluidos.Rows
+                c8c325b12392febcfa2a4701dd2b933cf.EjecutarBD("insert into lista_tarifa (Id_Lista, Id_articulo, Precio) values (?, ?, ?)", cdf0824a2e7fade8f27a63a803e3eac03, _fila.Cells(0).Value, _fila.Cells(2).Value)
+            Next
+        ElseIf c2fb861216e08fe9986c83d142411d2ca = "NuevaLista" Then
+            ' The panel has no field for the other columns: they get plain values, since
+            ' lista_utilizadas reads them.
+            c8c325b12392febcfa2a4701dd2b933cf.EjecutarBD("insert into listas (Nombre, Activo, Cond_geografica, fechadesde, fechahasta, Fechacaducidad, Canal_Venta, Divisa) values (?, ?, ?, ?, ?, ?, ?, ?)", Txt_nombrelista.Text, True, "", desde, hasta, hasta, "", "")
+        End If
+        bt_cancelar_Click(sender, e)
+    End Sub
+
+    Private Sub bt_cancelar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_cancelar.Click
+        bt_aceptar.Visible = False
+        bt_cancelar.Visible = False
+        Panel_lista_producto.Visible = False
+        Timer_anadirproductos.Enabled = False
+        c2fb861216e08fe9986c83d142411d2ca = ""
+        Call bt_volverlista_Click(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the detail panel empty and editable for a new list, left only through accept or cancel.
+    ''' </summary>
+    Private Sub cmdnuevo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdnuevo.Click
+        Txt_nombrelista.Text = ""
+        DateTimePicker_desde.Value = Date.Today
+        DateTimePicker_hasta.Value = Date.Today
+        DateTimePicker_horadesde.Text = "00:00"
+        DateTimePicker_horahasta.Text = "00:00"
+        grid_productosincluidos.Rows.Clear()
+        For Each _campo As Control In {Txt_nombrelista, DateTimePicker_desde, DateTimePicker_hasta, DateTimePicker_horadesde, DateTimePicker_horahasta}
+            _campo.Enabled = True
+        Next
+        Panel_lista.Visible = True
+        panel_listaprecios.Visible = False
+        Panel_lista_producto.Visible = False
+        bt_anadirproductos.Visible = False
+        cmdnuevo.Visible = False
+        bt_salir.Visible = False
+        bt_aceptar.Visible = True
+        bt_cancelar.Visible = True
+        c2fb861216e08fe9986c83d142411d2ca = "NuevaLista"
+    End Sub
+
+#End Region
+
 #Region "Panel lista_Lista_Producto"
 
     Sub cargarlistaproductos()
