@@ -13,7 +13,7 @@ Public Class AnadirTests
         f.bt_anadirproductos.PerformClick()
         For Each producto In {"Agua", "Leche"}
             Dim fila = f.grid_productos.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(1).Value = producto).Index
-            GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.grid_productos, {New DataGridViewCellEventArgs(1, fila)})
+            Clic(f.grid_productos, "OnCellClick", 1, fila)
         Next
         f.grid_productosincluidos.Rows(1).Cells(2).Value = 0.8D
         f.grid_productosincluidos.Rows(2).Cells(2).Value = 1.1D

@@ -9,7 +9,11 @@ Public Class ListaTests
         Dim grid = f.grid_lista_precios
         Dim fila = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(1).Value = lista).Index
         grid.CurrentCell = grid.Rows(fila).Cells(columna)
-        GetType(DataGridView).GetMethod("OnCellContentClick", Privado).Invoke(grid, {New DataGridViewCellEventArgs(grid.Columns(columna).Index, fila)})
+        Clic(grid, "OnCellContentClick", grid.Columns(columna).Index, fila)
+    End Sub
+
+    Public Shared Sub Clic(grid As DataGridView, evento As String, columna As Integer, fila As Integer)
+        GetType(DataGridView).GetMethod(evento, Privado).Invoke(grid, {New DataGridViewCellEventArgs(columna, fila)})
     End Sub
 
     ''' <summary>Runs accion and answers the message box that it opens; returns the box's text.</summary>
