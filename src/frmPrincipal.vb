@@ -441,7 +441,6 @@ Partial Public Class frmPrincipal
         Next
         Panel_lista.Visible = True
         panel_listaprecios.Visible = False
-        Panel_lista_producto.Visible = False
         bt_anadirproductos.Visible = False
         cmdnuevo.Visible = False
         bt_salir.Visible = False
