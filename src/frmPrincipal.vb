@@ -1,11 +1,3 @@
-Imports System
-Imports System.Data
-Imports System.Data.OleDb
-Imports System.Drawing
-Imports System.Drawing.Printing
-Imports System.Runtime.InteropServices
-
-
 Partial Public Class frmPrincipal
     Inherits System.Windows.Forms.Form
 
