@@ -93,7 +93,6 @@ Partial Public Class frmPrincipal
 
     Private Sub RellenarPanelTerminales()
 
-        Dim contador As Integer = 0
         'Relleno el Objeto Panel Tactil
         Dim listaObjetos As New System.Collections.Generic.List(Of Object)
         ' Only terminals with male=true are listed, plus whatever condition ConstantesNet.ParaMdi
@@ -113,19 +112,15 @@ Partial Public Class frmPrincipal
             ' Every button shares this handler and is told apart only by its Valor.
             AddHandler objPanel_Terminal.ClickBoton, AddressOf RellenarDatosTerminal
             listaObjetos.Add(objPanel_Terminal)
-            contador = contador + 1
         End While
         panelTerminales.MostrarLista(listaObjetos)
 
     End Sub
 
     Private Sub RellenarDatosTerminal(sender As Object, e As Object)
-        Dim _Objeto As New PanelTactil2017.ObjetoPanel
-        ' The ObjetoPanel created on the line above is replaced by the clicked button passed in e.
-        _Objeto = e
-        ' Valor carries the id_terminal set in RellenarPanelTerminales. CLng is narrowed into an
-        ' Integer field, so an id above Int32.MaxValue raises an overflow.
-        Me.c7a0f232c9fd5456492f2ae0b6774d3b5 = CLng(_Objeto.Valor)
+        ' e is the clicked button; its Valor carries the id_terminal set in RellenarPanelTerminales.
+        Dim _Objeto As PanelTactil2017.ObjetoPanel = e
+        Me.c7a0f232c9fd5456492f2ae0b6774d3b5 = _Objeto.Valor
         lblTerminal.Text = "ID: " & c7a0f232c9fd5456492f2ae0b6774d3b5
         lblTerminal.Visible = True
     End Sub
