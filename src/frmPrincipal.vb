@@ -183,36 +183,32 @@ Partial Public Class frmPrincipal
     End Sub
 
     Sub lista_utilizadas()
-        Dim m_n As Integer
         Dim nombre_lista As String
         Dim fdesde, fhasta, fcaducidad As Date
         Dim Canal_venta, Divisa As String
-        Dim Activa As Integer
         grid_lista_precios.Rows.Clear()
         Dim CadenaSQL As String = "select * from listas order by nombre"
         Dim _Dtlista As DataTableReader = c8c325b12392febcfa2a4701dd2b933cf.ConsultaBD_DataTableReader(CadenaSQL)
         While _Dtlista.Read()
             ' Only Cond_geografica is checked for DBNull. A Null in any other field read here
             ' fails the cast, so those columns must always hold a value.
-            Activa = _Dtlista("Activo")
             nombre_lista = _Dtlista("Nombre")
             fdesde = _Dtlista("fechadesde")
             fhasta = _Dtlista("fechahasta")
             fcaducidad = _Dtlista("Fechacaducidad")
             Canal_venta = _Dtlista("Canal_Venta")
             Divisa = _Dtlista("Divisa")
-            m_n = grid_lista_precios.RowCount
             Dim _fila As Integer = grid_lista_precios.Rows.Add()
-            grid_lista_precios.Rows(m_n).Cells(0).Value = _Dtlista("Id_Lista")
-            grid_lista_precios.Rows(m_n).Cells(1).Value = nombre_lista
-            grid_lista_precios.Rows(m_n).Cells(2).Value = IIf(IsDBNull(_Dtlista("Cond_geografica")), "", _Dtlista("Cond_geografica"))
+            grid_lista_precios.Rows(_fila).Cells(0).Value = _Dtlista("Id_Lista")
+            grid_lista_precios.Rows(_fila).Cells(1).Value = nombre_lista
+            grid_lista_precios.Rows(_fila).Cells(2).Value = IIf(IsDBNull(_Dtlista("Cond_geografica")), "", _Dtlista("Cond_geografica"))
             ' In a custom format string "/" is the current culture's date separator, so the text
             ' shown follows regional settings.
-            grid_lista_precios.Rows(m_n).Cells(3).Value = fdesde.ToString("dd/MM/yyyy")
-            grid_lista_precios.Rows(m_n).Cells(4).Value = fhasta.ToString("dd/MM/yyyy")
-            grid_lista_precios.Rows(m_n).Cells(5).Value = fcaducidad.ToString("dd/MM/yyyy")
-            grid_lista_precios.Rows(m_n).Cells(6).Value = Canal_venta
-            grid_lista_precios.Rows(m_n).Cells(7).Value = Divisa
+            grid_lista_precios.Rows(_fila).Cells(3).Value = fdesde.ToString("dd/MM/yyyy")
+            grid_lista_precios.Rows(_fila).Cells(4).Value = fhasta.ToString("dd/MM/yyyy")
+            grid_lista_precios.Rows(_fila).Cells(5).Value = fcaducidad.ToString("dd/MM/yyyy")
+            grid_lista_precios.Rows(_fila).Cells(6).Value = Canal_venta
+            grid_lista_precios.Rows(_fila).Cells(7).Value = Divisa
         End While
 
     End Sub
