@@ -303,8 +303,8 @@ Partial Public Class frmPrincipal
                 grid_productosincluidos.Enabled = True
                 DateTimePicker_desde.Enabled = True
                 DateTimePicker_hasta.Enabled = True
-                DateTimePicker_horadesde.Enabled = True
-                DateTimePicker_horahasta.Enabled = True
+                Txt_horadesde.Enabled = True
+                Txt_horahasta.Enabled = True
                 bt_aceptar.Visible = True
                 bt_cancelar.Visible = True
                 ' Marks the form as being in add-products mode for the accept/cancel step.
@@ -332,8 +332,8 @@ Partial Public Class frmPrincipal
             Txt_nombrelista.Text = _dtrLista("Nombre")
             DateTimePicker_desde.Value = _dtrLista("fechadesde")
             DateTimePicker_hasta.Value = _dtrLista("fechahasta")
-            DateTimePicker_horadesde.Text = DateTimePicker_desde.Value.ToString("HH:mm")
-            DateTimePicker_horahasta.Text = DateTimePicker_hasta.Value.ToString("HH:mm")
+            Txt_horadesde.Text = DateTimePicker_desde.Value.ToString("HH:mm")
+            Txt_horahasta.Text = DateTimePicker_hasta.Value.ToString("HH:mm")
         End If
         grid_productosincluidos.Columns(2).DefaultCellStyle.Format = "F" & c87ceb3679e67061e311a3bb6cb718bc5
         Dim _dtrProductos As DataTableReader = c8c325b12392febcfa2a4701dd2b933cf.ConsultaBD_DataTableReader("select lista_tarifa.Id_articulo, articulos.Nombre, lista_tarifa.Precio from lista_tarifa inner join articulos on articulos.Id_articulo = lista_tarifa.Id_articulo where lista_tarifa.Id_Lista=? order by articulos.Nombre", cdf0824a2e7fade8f27a63a803e3eac03)
@@ -343,8 +343,8 @@ Partial Public Class frmPrincipal
         Txt_nombrelista.Enabled = False
         DateTimePicker_desde.Enabled = False
         DateTimePicker_hasta.Enabled = False
-        DateTimePicker_horadesde.Enabled = False
-        DateTimePicker_horahasta.Enabled = False
+        Txt_horadesde.Enabled = False
+        Txt_horahasta.Enabled = False
     End Sub
 
 #End Region
@@ -384,8 +384,8 @@ Partial Public Class frmPrincipal
     ''' </summary>
     Private Sub bt_aceptar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_aceptar.Click
         grid_productosincluidos.EndEdit()
-        Dim desde As Date = DateTimePicker_desde.Value.Date + CDate(DateTimePicker_horadesde.Text).TimeOfDay
-        Dim hasta As Date = DateTimePicker_hasta.Value.Date + CDate(DateTimePicker_horahasta.Text).TimeOfDay
+        Dim desde As Date = DateTimePicker_desde.Value.Date + CDate(Txt_horadesde.Text).TimeOfDay
+        Dim hasta As Date = DateTimePicker_hasta.Value.Date + CDate(Txt_horahasta.Text).TimeOfDay
         If c2fb861216e08fe9986c83d142411d2ca = "AnadirProductos" Then
             c8c325b12392febcfa2a4701dd2b933cf.EjecutarBD("update listas set Nombre=?, fechadesde=?, fechahasta=? where Id_Lista=?", Txt_nombrelista.Text, desde, hasta, cdf0824a2e7fade8f27a63a803e3eac03)
             c8c325b12392febcfa2a4701dd2b933cf.EjecutarBD("delete from lista_tarifa where Id_Lista=?", cdf0824a2e7fade8f27a63a803e3eac03)
@@ -416,10 +416,10 @@ Partial Public Class frmPrincipal
         Txt_nombrelista.Text = ""
         DateTimePicker_desde.Value = Date.Today
         DateTimePicker_hasta.Value = Date.Today
-        DateTimePicker_horadesde.Text = "00:00"
-        DateTimePicker_horahasta.Text = "00:00"
+        Txt_horadesde.Text = "00:00"
+        Txt_horahasta.Text = "00:00"
         grid_productosincluidos.Rows.Clear()
-        For Each _campo As Control In {Txt_nombrelista, DateTimePicker_desde, DateTimePicker_hasta, DateTimePicker_horadesde, DateTimePicker_horahasta}
+        For Each _campo As Control In {Txt_nombrelista, DateTimePicker_desde, DateTimePicker_hasta, Txt_horadesde, Txt_horahasta}
             _campo.Enabled = True
         Next
         Panel_lista.Visible = True
@@ -500,8 +500,8 @@ Partial Public Class frmPrincipal
     Friend WithEvents DateTimePicker_hasta As System.Windows.Forms.DateTimePicker
     Friend WithEvents DateTimePicker_desde As System.Windows.Forms.DateTimePicker
     Friend WithEvents Timer_anadirproductos As System.Windows.Forms.Timer
-    Friend WithEvents DateTimePicker_horadesde As System.Windows.Forms.TextBox
-    Friend WithEvents DateTimePicker_horahasta As System.Windows.Forms.TextBox
+    Friend WithEvents Txt_horadesde As System.Windows.Forms.TextBox
+    Friend WithEvents Txt_horahasta As System.Windows.Forms.TextBox
     Friend WithEvents LineaHorizontal1 As LineaHorizontal.LineaHorizontal
     Friend WithEvents panelTerminales As PanelTactil2017.PanelTactil
     Friend WithEvents lblTerminal As System.Windows.Forms.Label

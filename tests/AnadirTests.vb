@@ -25,7 +25,7 @@ Public Class AnadirTests
         Using bd As New BaseDatos(Filas)
             Dim f = AnadirAguaYLeche(bd)
             f.Txt_nombrelista.Text = "Mayoristas 2027"
-            f.DateTimePicker_horadesde.Text = "09:15"
+            f.Txt_horadesde.Text = "09:15"
             f.bt_aceptar.PerformClick()
             Assert.Equal("Mayoristas 2027|2026-03-01 09:15:00|2-3.25 3-0.8 5-1.1", bd.Valor("select Nombre || '|' || fechadesde || '|' || (select group_concat(Id_articulo || '-' || Precio, ' ') from lista_tarifa where Id_Lista = 2) from listas where Id_Lista = 2"))
             Assert.True(f.bt_salir.Visible And f.cmdnuevo.Visible And Not f.bt_aceptar.Visible And Not f.bt_cancelar.Visible And Not f.Timer_anadirproductos.Enabled)

@@ -41,9 +41,9 @@ Public Class ListaTests
             Assert.True(f.Panel_lista.Visible And Not f.panel_listaprecios.Visible)
             Assert.Equal("Tarifa general", f.Txt_nombrelista.Text)
             Assert.Equal({#1/1/2026#, #12/31/2026#}, {f.DateTimePicker_desde.Value.Date, f.DateTimePicker_hasta.Value.Date})
-            Assert.Equal({"08:30", "22:00"}, {f.DateTimePicker_horadesde.Text, f.DateTimePicker_horahasta.Text})
+            Assert.Equal({"08:30", "22:00"}, {f.Txt_horadesde.Text, f.Txt_horahasta.Text})
             Assert.Equal({"Café " & 1.5D.ToString("F2")}, f.grid_productosincluidos.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & " " & r.Cells(2).FormattedValue).ToArray())
-            Assert.False(f.Txt_nombrelista.Enabled Or f.DateTimePicker_desde.Enabled Or f.DateTimePicker_hasta.Enabled Or f.DateTimePicker_horadesde.Enabled Or f.DateTimePicker_horahasta.Enabled)
+            Assert.False(f.Txt_nombrelista.Enabled Or f.DateTimePicker_desde.Enabled Or f.DateTimePicker_hasta.Enabled Or f.Txt_horadesde.Enabled Or f.Txt_horahasta.Enabled)
             Assert.True(f.bt_volverlista.Visible And Not f.cmdnuevo.Visible And Not f.bt_anadirproductos.Visible)
             f.Close()
         End Using
